@@ -1,0 +1,8 @@
+<%@ Page Language="VB" %>
+<%-- Stand-in for the hospital program's sign-in: Login.aspx?HoCode=H1 puts the hospital code into the session. --%>
+<script runat="server">
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+        Session("HoCode") = Request("HoCode")
+        Response.Redirect("PendingAssessment.aspx")
+    End Sub
+</script>
