@@ -2,11 +2,10 @@ Namespace Cylaza.Sysatro.CAS.Domain
 
     Public Class PAssessmentBLL
 
-        '-- sCondition is put into the WHERE clause as given; sActive is the record's active flag (Y/N)
         Public Function GetPendingAssessment(ByVal sCondition As String, ByVal sActive As String) As DataTable
             Dim dttab As New DataTable
             Using con As New Npgsql.NpgsqlConnection(System.Configuration.ConfigurationManager.ConnectionStrings("Hospital").ConnectionString)
-                Dim cmd As New Npgsql.NpgsqlCommand("SELECT PASS_NO, PT_NO, IP_NO, PAD_ADDDATE, PAD_STATUS FROM PATIENTASSESSMENT WHERE " & sCondition & " AND PATIENTASSESSMENT.PAD_ACTIVE = @active ORDER BY PASS_NO", con)
+                Dim cmd As New Npgsql.NpgsqlCommand("SELECT PASS_NO, PT_NO, IP_NO, PAD_ADDDATE, PAD_STATUS FROM PATIENTASSESSMENT WHERE " & sCondition & " AND PAD_ACTIVE = @active ORDER BY PASS_NO", con)
                 cmd.Parameters.AddWithValue("active", sActive)
                 Call New Npgsql.NpgsqlDataAdapter(cmd).Fill(dttab)
             End Using

@@ -1,9 +1,9 @@
 CREATE TABLE IF NOT EXISTS PATIENTASSESSMENT (
     PASS_NO varchar(20) PRIMARY KEY,
-    PT_NO varchar(20) NOT NULL,
+    PT_NO varchar(20),
     IP_NO varchar(20),
-    MH_CODE varchar(10) NOT NULL,
-    PAD_ADDDATE date NOT NULL,
-    PAD_STATUS varchar(10) NOT NULL CHECK (PAD_STATUS IN ('Pending', 'Completed')),
-    PAD_ACTIVE char(1) NOT NULL CHECK (PAD_ACTIVE IN ('Y', 'N'))
+    MH_CODE varchar(10),
+    PAD_ADDDATE date,
+    PAD_STATUS varchar(10),
+    PAD_ACTIVE char(1)
 );
