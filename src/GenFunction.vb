@@ -1,6 +1,5 @@
 Public Class GenFunction
 
-    '-- sends the user to the sign-in page when the session holds no hospital code
     Public Sub CheckSession()
         If CStr(HttpContext.Current.Session("HoCode")) = "" Then
             HttpContext.Current.Response.Redirect("~/Login.aspx")

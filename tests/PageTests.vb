@@ -7,20 +7,20 @@ Public Class PageTests
 
     Private ReadOnly client As New HttpClient(New HttpClientHandler With {.CookieContainer = New CookieContainer, .AllowAutoRedirect = False}) With {.BaseAddress = New Uri("http://127.0.0.1:8080/")}
 
-    Private Function Html(ByVal url As String) As String
+    Private Function Html(url As String) As String
         Return client.GetStringAsync(url).Result
     End Function
 
-    Private Function SignIn(ByVal hoCode As String) As String
+    Private Function SignIn(hoCode As String) As String
         client.GetAsync("Login.aspx?HoCode=" & hoCode).Wait()
         Return Html("PendingAssessment.aspx")
     End Function
 
-    Private Shared Function Rows(ByVal html As String) As Integer
+    Private Shared Function Rows(html As String) As Integer
         Return Regex.Matches(html, "<td>A").Count
     End Function
 
-    Private Function PostBack(ByVal html As String, ByVal target As String, ByVal argument As String) As HttpResponseMessage
+    Private Function PostBack(html As String, target As String, argument As String) As HttpResponseMessage
         Dim fields As New Dictionary(Of String, String) From {{"__EVENTTARGET", target}, {"__EVENTARGUMENT", argument}, {"hidHeight", "3"}}
         For Each name In {"__VIEWSTATE", "__EVENTVALIDATION"}
             fields(name) = Regex.Match(html, "id=""" & name & """ value=""([^""]*)""").Groups(1).Value
