@@ -6,10 +6,10 @@ Partial Class PAssessment_PendingAssessment
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
-        If Not IsPostBack Then
-            Dim objgencls As New GenFunction
-            objgencls.CheckSession()
+        Dim objgencls As New GenFunction
+        objgencls.CheckSession()
 
+        If Not IsPostBack Then
             Call LoadPendingAssessment()
         End If
 

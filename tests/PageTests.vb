@@ -58,9 +58,12 @@ Public Class PageTests
 
     <Fact>
     Public Sub PagingShowsNextPageInHidHeightRows()
-        Dim page = PostBack(SignIn("H1"), "grdResults", "Page$2").Content.ReadAsStringAsync().Result
+        Dim list = SignIn("H1")
+        Dim page = PostBack(list, "grdResults", "Page$2").Content.ReadAsStringAsync().Result
         Assert.Contains("<td>A03</td>", page)
         Assert.Equal(3, Rows(page))
+        client.GetAsync("Login.aspx").Wait()
+        Assert.EndsWith("/Login.aspx", PostBack(list, "grdResults", "Page$2").Headers.Location.OriginalString)
     End Sub
 
     <Fact>
