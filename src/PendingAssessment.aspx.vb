@@ -24,7 +24,7 @@ Partial Class PAssessment_PendingAssessment
         '-- if Pt_No is passed via Query string, just retrive the pending assessment details
         '-- for the patient
         If Request("Pt_No") <> "" Then
-            dttab = ObjPAss.GetPendingAssessment("  PATIENTASSESSMENT.PT_NO ='" & Request("PT_NO").Trim.Replace("'", "''") & "' AND PATIENTASSESSMENT.mh_code='" & Session("HoCode").ToString().Trim() & "'  AND  Trim(PATIENTASSESSMENT.PAD_ADDDATE)=to_date('" & Today.Date.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "','dd/MM/yyyy')  ", "Y")
+            dttab = ObjPAss.GetPendingAssessment("  PATIENTASSESSMENT.PT_NO ='" & Request("PT_NO").Trim.Replace("'", "''") & "' AND PATIENTASSESSMENT.mh_code='" & Session("HoCode").ToString().Trim() & "'  AND  Trim(PATIENTASSESSMENT.PAD_ADDDATE)=to_date('" & Today.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "','dd/MM/yyyy')  ", "Y")
         Else
             dttab = ObjPAss.GetPendingAssessment(" PATIENTASSESSMENT.mh_code='" & Session("HoCode").ToString().Trim() & "'", "Y")
         End If
@@ -64,7 +64,7 @@ Partial Class PAssessment_PendingAssessment
                 Mode = "V"
             End If
 
-            Response.Redirect("Assessment.aspx?PAssNo=" & PassNo & "&Mode=" & Mode & "&IPNO=" & ipno & "")
+            Response.Redirect("Assessment.aspx?PAssNo=" & PassNo & "&Mode=" & Mode & "&IPNO=" & ipno)
 
         End If
 
